@@ -246,7 +246,10 @@ Namespace ChartDirector
             Dim title As String = Nothing
             For Each area As Match In Regex.Matches(ImageMap & "", "coords=""(\d+),(\d+),(\d+),(\d+)""[^>]*title=(['""])(.*?)\5")
                 Dim c As GroupCollection = area.Groups
-                If e.X >= CInt(c(1).Value) AndAlso e.Y >= CInt(c(2).Value) AndAlso e.X <= CInt(c(3).Value) AndAlso e.Y <= CInt(c(4).Value) Then title = c(6).Value
+                If e.X >= CInt(c(1).Value) AndAlso e.Y >= CInt(c(2).Value) AndAlso e.X <= CInt(c(3).Value) AndAlso e.Y <= CInt(c(4).Value) Then
+                    title = c(6).Value ' as in HTML, the first area that holds the point
+                    Exit For
+                End If
             Next
             If title = shownTitle Then Return
             shownTitle = title
