@@ -137,9 +137,9 @@ Public Class frmEarnedValue
             For jCnt As Integer = 1 To iCnt
                 BT(jCnt) = BT(jCnt) + BT(jCnt - 1)
             Next
-
-            ReDim Preserve BT(iCnt)
         End If
+
+        ReDim Preserve BT(iCnt)
 
 
         Dim retPT As TimeScaleValues = proj.ProjectSummaryTask.TimeScaleData(proj.ProjectSummaryTask.Start, proj.ProjectSummaryTask.Finish, PjTaskTimescaledData.pjTaskTimescaledWork, timeUnits)
@@ -175,9 +175,9 @@ Public Class frmEarnedValue
             For jCnt As Integer = 1 To iCnt
                 PT(jCnt) = PT(jCnt) + PT(jCnt - 1)
             Next
-
-            ReDim Preserve PT(iCnt)
         End If
+
+        ReDim Preserve PT(iCnt)
 
         ' The date labels come from whichever of BT or PT returned more buckets, so every chart
         ' column has a label.
