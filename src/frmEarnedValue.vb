@@ -346,7 +346,7 @@ Public Class frmEarnedValue
         If (chkBT.Checked And BT.Length > iNumDataPts) Then iNumDataPts = BT.Length
         If (chkPT.Checked And PT.Length > iNumDataPts) Then iNumDataPts = PT.Length
 
-        ReDim dateData(iNumDataPts)
+        ReDim dateData(iNumDataPts - 1)
         For iCnt As Integer = 0 To iNumDataPts - 1
             dateData(iCnt) = sDate(iCnt)
         Next

@@ -38,11 +38,11 @@ Public Class EarnedValueTests
         Assert.Contains("[BT] 01/08/2026: Value=32", Titles(window))
         Assert.Contains("[PT] 01/08/2026: Value=40", Titles(window))
 
-        ' The status date, 01/07/2026, starts the third of five x slots: a red dashed mark at x = 55 + 720 * 2 / 4.
+        ' The status date, 01/07/2026, starts the third of four x slots: a red dashed mark at x = 55 + 720 * 2 / 3.
         Dim chart As Bitmap = CType(Find(window, "WinChartViewer1"), PictureBox).Image
         Dim red As Func(Of Integer, Integer) = Function(x) Enumerable.Range(58, 295).Count(Function(y) chart.GetPixel(x, y).ToArgb() = Color.Red.ToArgb())
-        Assert.InRange(red(415), 100, 200)
-        Assert.InRange(red(380), 0, 10)
+        Assert.InRange(red(535), 100, 200)
+        Assert.InRange(red(415), 0, 10)
         window.Close()
     End Sub
 
