@@ -431,6 +431,7 @@ Public Class frmEarnedValue
         'Create a graphics instance
         Dim mygraphics As Graphics = Me.CreateGraphics()
         'Create an empty bitmap image the same dimensions as the form 
+        If formImage IsNot Nothing Then formImage.Dispose()
         formImage = New Bitmap(Me.Size.Width, Me.Size.Height, mygraphics)
         'Create a target graphics to perform the save
         Dim formGraphics As Graphics = Graphics.FromImage(formImage)
@@ -456,6 +457,8 @@ Public Class frmEarnedValue
         'Clean up 
         mygraphics.ReleaseHdc(dc1)
         formGraphics.ReleaseHdc(dc2)
+        mygraphics.Dispose()
+        formGraphics.Dispose()
     End Sub
 
     Private Sub btnRedraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRedraw.Click
