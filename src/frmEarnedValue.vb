@@ -92,12 +92,12 @@ Public Class frmEarnedValue
         iCnt = 0
 
         For Each tsv In retBT
-            Dim tempInt As Double
+            Dim bucketValue As Double
             Try
-                ' TryParse sets tempInt to 0 when it fails, so a blank bucket counts as zero.
-                Double.TryParse(tsv.Value.ToString, tempInt)
+                ' TryParse sets bucketValue to 0 when it fails, so a blank bucket counts as zero.
+                Double.TryParse(tsv.Value.ToString, bucketValue)
                 ' Timescaled work comes back in minutes. For example, 2400 becomes 40 hours.
-                BT(iCnt) = tempInt / 60.0 'hours
+                BT(iCnt) = bucketValue / 60.0 'hours
             Catch ex As Exception
                 BT(iCnt) = 0.0
             End Try
@@ -150,12 +150,12 @@ Public Class frmEarnedValue
         iCnt = 0
 
         For Each tsv In retPT
-            Dim tempInt As Double
-            tempInt = 0
+            Dim bucketValue As Double
+            bucketValue = 0
 
             Try
-                Double.TryParse(tsv.Value.ToString, tempInt)
-                PT(iCnt) = tempInt / 60.0 'hours
+                Double.TryParse(tsv.Value.ToString, bucketValue)
+                PT(iCnt) = bucketValue / 60.0 'hours
             Catch ex As Exception
                 PT(iCnt) = 0.0
             End Try
@@ -215,11 +215,11 @@ Public Class frmEarnedValue
         iCnt = 0
 
         For Each tsv In retPV
-            Dim tempInt As Double
+            Dim bucketValue As Double
 
             Try
-                Double.TryParse(tsv.Value.ToString, tempInt)
-                PV(iCnt) = tempInt
+                Double.TryParse(tsv.Value.ToString, bucketValue)
+                PV(iCnt) = bucketValue
             Catch ex As Exception
                 PV(iCnt) = 0.0
             End Try
@@ -253,11 +253,11 @@ Public Class frmEarnedValue
         iCnt = 0
 
         For Each tsv In retEV
-            Dim tempInt As Double
+            Dim bucketValue As Double
 
             Try
-                Double.TryParse(tsv.Value.ToString, tempInt)
-                EV(iCnt) = tempInt
+                Double.TryParse(tsv.Value.ToString, bucketValue)
+                EV(iCnt) = bucketValue
             Catch ex As Exception
                 EV(iCnt) = 0.0
             End Try
@@ -285,11 +285,11 @@ Public Class frmEarnedValue
         iCnt = 0
 
         For Each tsv In retAC
-            Dim tempInt As Double
+            Dim bucketValue As Double
 
             Try
-                Double.TryParse(tsv.Value.ToString, tempInt)
-                AC(iCnt) = tempInt
+                Double.TryParse(tsv.Value.ToString, bucketValue)
+                AC(iCnt) = bucketValue
             Catch ex As Exception
                 AC(iCnt) = 0.0
             End Try
