@@ -57,11 +57,11 @@ Public Class frmEarnedValue
         Me.StartPosition = FormStartPosition.CenterScreen
         statusDateIndex = -1
 
-        Dim sD As Date
+        Dim dStatusDate As Date
         ' When no status date is set, today is used for the status mark.
         If IsDate(proj.StatusDate) Then
-            sD = proj.StatusDate
-        Else : sD = Today
+            dStatusDate = proj.StatusDate
+        Else : dStatusDate = Today
         End If
 
         ' Calendar days from project start to finish. This one count picks both the bucket size
@@ -114,7 +114,7 @@ Public Class frmEarnedValue
                 ' The status mark is set only when a bucket starts exactly on the status date.
                 ' With weekly or monthly buckets, a status date that falls mid-bucket leaves the
                 ' index at -1.
-                If (dDate(iCnt).Date = sD.Date) Then
+                If (dDate(iCnt).Date = dStatusDate.Date) Then
                     statusDateIndex = iCnt
                 End If
             Catch
