@@ -37,13 +37,13 @@ Public Class frmEarnedValue
         getEVData()
         displayChart()
 
-        txtCPI.Text = FormatNumber(proj.ProjectSummaryTask.CPI.ToString, 3)
+        txtCPI.Text = FormatNumber(proj.ProjectSummaryTask.CPI, 3)
         txtCV.Text = FormatCurrency(proj.ProjectSummaryTask.CV, 0)
         ' CVPercent is already in percent units, and FormatPercent multiplies by 100 again. For
         ' example, 12.5 becomes 0.125 and shows as 12.50%.
         txtCVP.Text = FormatPercent(proj.ProjectSummaryTask.CVPercent / 100, 2)
         txtEAC.Text = FormatCurrency(proj.ProjectSummaryTask.EAC, 0)
-        txtSPI.Text = FormatNumber(proj.ProjectSummaryTask.SPI.ToString, 3)
+        txtSPI.Text = FormatNumber(proj.ProjectSummaryTask.SPI, 3)
         txtSV.Text = FormatCurrency(proj.ProjectSummaryTask.SV, 0)
         txtSVP.Text = FormatPercent(proj.ProjectSummaryTask.SVPercent / 100, 2)
 
