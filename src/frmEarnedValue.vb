@@ -452,8 +452,7 @@ Public Class frmEarnedValue
         offsetY = FormBorderHeight - offsetX
 
         ' Copying from the negative offsets of the client DC pulls in the window frame as well.
-        ' &HCC0020 is the GDI SRCCOPY raster operation.
-        BitBlt(dc2, 0, 0, Me.ClientRectangle.Width + FormBorderWidth, Me.ClientRectangle.Height + FormBorderHeight, dc1, 0 - offsetX, 0 - offsetY, &HCC0020)
+        BitBlt(dc2, 0, 0, Me.ClientRectangle.Width + FormBorderWidth, Me.ClientRectangle.Height + FormBorderHeight, dc1, 0 - offsetX, 0 - offsetY, CopyPixelOperation.SourceCopy)
         'Clean up 
         mygraphics.ReleaseHdc(dc1)
         formGraphics.ReleaseHdc(dc2)
